@@ -131,7 +131,7 @@ Public Class Form1
         SaveFileDialog1.DefaultExt = "bmp"
         SaveFileDialog1.Filter = "BMP  files (*.bmp)|*.bmp|All files (*.*)|*.*"
         SaveFileDialog1.ShowDialog()
-        axSolmetixMain1.SaveFingerTemplateAsJPG(SaveFileDialog1.FileName)
+        axSolmetixMain1.SaveFingerTemplateAsBMP(SaveFileDialog1.FileName)
     End Sub
 
     Private Sub btnEncrypt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEncrypt.Click
@@ -454,7 +454,7 @@ Public Class Form1
                         lblFingerIndexResult.Text = Convert.ToString(axSolmetixMain1.FingerIndex)
 
                         Dim sTmpl As String = axSolmetixMain1.RegisterTemplate
-                        Dim iRet As Integer = axSolmetixMain1.AddRegTemplateToBuffer(FHandle, iD, sTmpl)
+                        Dim iRet As Integer = axSolmetixMain1.AddRegTemplateToBuffer(FHandle, Convert.ToInt32(txtUsernameBuffer.Text), sTmpl)
 
                         If iRet = 0 Then
                             listBox1.Items.Add("Register template into buffer failed!")
