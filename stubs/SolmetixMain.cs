@@ -1,6 +1,6 @@
 // Stand-in for the SOLMETIX sensor control (an ActiveX control over a USB fingerprint sensor),
 // which can't be had here. The finger on the sensor is the image file named by the setting
-// SOLMETIX_SENSOR. A template is text computed from an image's pixels: which cells of a 16 x 16
+// SOLMETIX_SENSOR. A template is text computed from an image's pixels: which cells of a 32 x 32
 // grid over the image are darker than the image's middle grey, after the engine version.
 namespace Solmetix
 {
@@ -15,7 +15,7 @@ namespace Solmetix
 
     public class SolmetixMain : ISolmetixMain
     {
-        private const int Grid = 16;
+        private const int Grid = 32;
         private const string Hex = "0123456789ABCDEF";
         private int engineVersion = 9;
         private Bitmap lastImage;

@@ -277,7 +277,7 @@ namespace SOLMETIX_2.Tests
             using (Window window = new Window())
             {
                 RegisterFromFile(window, "alice", window.Image(1));
-                window.Sensor(window.Image(1, changed: 64));
+                window.Sensor(window.Image(1, changed: 256));
                 window.Click("btnVerify");
                 window.Type("edt1to1", "90");
                 window.Click("btnSet1to1");

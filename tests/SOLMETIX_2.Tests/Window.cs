@@ -98,7 +98,7 @@ namespace SOLMETIX_2.Tests
         }
 
         /// <summary>
-        /// A 64 x 64 grey image of 16 x 16 random cells; the first cells given as changed take
+        /// A 64 x 64 grey image of 32 x 32 random cells; the first cells given as changed take
         /// other values.
         /// </summary>
         public string Image(int seed, int changed = 0)
@@ -107,16 +107,16 @@ namespace SOLMETIX_2.Tests
             Random random = new Random(seed), other = new Random(seed + 1000);
             using (Bitmap image = new Bitmap(64, 64))
             {
-                for (int cell = 0; cell < 256; cell++)
+                for (int cell = 0; cell < 1024; cell++)
                 {
                     int grey = cell < changed ? other.Next(256) : random.Next(256);
                     if (cell < changed)
                     {
                         random.Next(256);
                     }
-                    for (int i = 0; i < 16; i++)
+                    for (int i = 0; i < 4; i++)
                     {
-                        image.SetPixel(cell % 16 * 4 + i % 4, cell / 16 * 4 + i / 4, Color.FromArgb(grey, grey, grey));
+                        image.SetPixel(cell % 32 * 2 + i % 2, cell / 32 * 2 + i / 2, Color.FromArgb(grey, grey, grey));
                     }
                 }
                 image.Save(file, ImageFormat.Png);

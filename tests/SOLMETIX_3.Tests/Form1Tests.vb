@@ -250,7 +250,7 @@ Public Class Form1Tests
     Public Sub AFingerMatchesOnlyWhileItsScoreReachesTheThreshold()
         Using window As New Window()
             RegisterFromFile(window, "alice", window.Image(1))
-            window.Sensor(window.Image(1, changed:=64))
+            window.Sensor(window.Image(1, changed:=256))
             window.Click("btnVerify")
             window.Type("txt1to1Threshold", "90")
             window.Click("btnSet1to1")

@@ -92,18 +92,18 @@ Public NotInheritable Class Window
     End Sub
 
     ''' <summary>
-    ''' A 64 x 64 grey image of 16 x 16 random cells; the first cells given as changed take other
+    ''' A 64 x 64 grey image of 32 x 32 random cells; the first cells given as changed take other
     ''' values.
     ''' </summary>
     Public Function Image(seed As Integer, Optional changed As Integer = 0) As String
         Dim file As String = Path.Combine(Folder, "finger" & seed & "-" & changed & ".png")
         Dim random As New Random(seed), other As New Random(seed + 1000)
         Using picture As New Bitmap(64, 64)
-            For cell As Integer = 0 To 255
+            For cell As Integer = 0 To 1023
                 Dim grey As Integer = If(cell < changed, other.Next(256), random.Next(256))
                 If cell < changed Then random.Next(256)
-                For i As Integer = 0 To 15
-                    picture.SetPixel((cell Mod 16) * 4 + i Mod 4, (cell \ 16) * 4 + i \ 4, Color.FromArgb(grey, grey, grey))
+                For i As Integer = 0 To 3
+                    picture.SetPixel((cell Mod 32) * 2 + i Mod 2, (cell \ 32) * 2 + i \ 2, Color.FromArgb(grey, grey, grey))
                 Next
             Next
             picture.Save(file, ImageFormat.Png)
