@@ -160,7 +160,7 @@ namespace Solmetix
 
         public int AddRegTemplateToBuffer(int FpHandle, int FPID, string Template)
         {
-            if (!this.buffers.TryGetValue(FpHandle, out Dictionary<int, string> buffer) || Bits(Template, out int version) == null)
+            if (!this.buffers.TryGetValue(FpHandle, out Dictionary<int, string> buffer) || Bits(Template, out _) == null)
             {
                 return 0;
             }
