@@ -119,6 +119,7 @@ namespace SOLMETIX_2.Tests
                 Assert.Equal(new[] { "Please enter your username" }, window.Messages);
                 Assert.Empty(window.Rows());
                 RegisterFromFile(window, "carol", window.Image(1));
+                window.Click("btnRegTplFromFile");
                 Assert.Equal("carol", window.Rows().Single()[1]);
                 Assert.Equal("Inserted  record", window.Messages.Last());
             }
@@ -249,6 +250,9 @@ namespace SOLMETIX_2.Tests
                 window.Type("txtUsernameBuffer", "1");
                 window.Click("btnRegTempIntoBuffer");
                 Assert.Equal("Duplicate User ID. Please insert others ID.", window.Messages.Last());
+                window.Type("txtUsernameBuffer", "abc");
+                window.Click("btnRegTempIntoBuffer");
+                Assert.Equal("Input string was not in a correct format.", window.Messages.Last());
                 window.Type("txtUsernameBuffer", "7");
                 window.Click("btnRegTempIntoBuffer");
                 Assert.Equal("Register template into buffer succesful!", window.Log.Last());
@@ -310,7 +314,7 @@ namespace SOLMETIX_2.Tests
                 window.Click("btnIdentifyFromBuffer");
                 window.Sensor(null);
                 window.Click("btnIdentifyFromBuffer");
-                Assert.Equal(new[] { "Verified Fingerprint: 1", "Verified failed!" }, window.Log.Where(line => line.StartsWith("Verified")));
+                Assert.Equal(new[] { "Verified Fingerprint: 1" }, window.Log.Where(line => line.StartsWith("Verified")));
                 int logged = window.Log.Count;
                 window.Click("btnRegister");
                 window.Click("btnVerify");

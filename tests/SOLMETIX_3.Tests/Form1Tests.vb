@@ -100,6 +100,7 @@ Public Class Form1Tests
             Assert.Equal(New String() {"Please enter your username"}, window.Messages)
             Assert.Empty(window.Rows())
             RegisterFromFile(window, "carol", window.Image(1))
+            window.Click("btnRegTplFromFile")
             Assert.Equal("carol", window.Rows().Single()(1))
         End Using
     End Sub
@@ -209,6 +210,9 @@ Public Class Form1Tests
             window.Type("txtUsernameBuffer", "1")
             window.Click("btnRegisterTempBuffer")
             Assert.Equal("Duplicate User ID. Please insert others ID.", window.Messages.Last())
+            window.Type("txtUsernameBuffer", "alice")
+            window.Click("btnRegisterTempBuffer")
+            Assert.Equal("Input string was not in a correct format.", window.Messages.Last())
             window.Type("txtUsernameBuffer", "7")
             window.Click("btnRegisterTempBuffer")
             Assert.Equal("Register template into buffer succesful!", window.Log.Last())
@@ -280,7 +284,7 @@ Public Class Form1Tests
             window.Click("btnIdentificationBuffer")
             window.Sensor(Nothing)
             window.Click("btnIdentificationBuffer")
-            Assert.Equal(New String() {"Verified Fingerprint: 1", "Verified failed!"}, window.Log.Where(Function(line) line.StartsWith("Verified")))
+            Assert.Equal(New String() {"Verified Fingerprint: 1"}, window.Log.Where(Function(line) line.StartsWith("Verified")))
             Dim logged As Integer = window.Log.Count
             window.Click("btnRegister")
             window.Click("btnVerify")

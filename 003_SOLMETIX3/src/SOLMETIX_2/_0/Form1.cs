@@ -537,22 +537,26 @@ namespace SOLMETIX_2._0
         }
 
         /// <summary>
-        /// The file name is handed to the sensor whatever ShowDialog returns.
+        /// The file name is handed to the sensor only when the dialog is answered with OK.
         /// </summary>
         private void btnSaveJpg_Click(object sender, EventArgs e)
         {
             this.SaveFileDialog1.DefaultExt = "jpg";
             this.SaveFileDialog1.Filter = "Jpeg files (*.jpg)|*.jpg|All files (*.*)|*.*";
-            this.SaveFileDialog1.ShowDialog();
-            this.axSolmetixMain2.SaveFingerTemplateAsJPG(this.SaveFileDialog1.FileName);
+            if (this.SaveFileDialog1.ShowDialog() == DialogResult.OK)
+            {
+                this.axSolmetixMain2.SaveFingerTemplateAsJPG(this.SaveFileDialog1.FileName);
+            }
         }
 
         private void btnSaveBmp_Click(object sender, EventArgs e)
         {
             this.SaveFileDialog1.DefaultExt = "bmp";
             this.SaveFileDialog1.Filter = "BMP  files (*.bmp)|*.bmp|All files (*.*)|*.*";
-            this.SaveFileDialog1.ShowDialog();
-            this.axSolmetixMain2.SaveFingerTemplateAsBMP(this.SaveFileDialog1.FileName);
+            if (this.SaveFileDialog1.ShowDialog() == DialogResult.OK)
+            {
+                this.axSolmetixMain2.SaveFingerTemplateAsBMP(this.SaveFileDialog1.FileName);
+            }
         }
 
         /// <summary>
@@ -589,21 +593,28 @@ namespace SOLMETIX_2._0
                 string passString = this.axSolmetixMain2.GetRegFingerTemplate(k);
                 if (passString != null)
                 {
-                    // Each row opens and closes its own connection. An exception from Open or
-                    // ExecuteNonQuery leaves the handler with that connection still open.
+                    // Each row opens and closes its own connection, also when the insert fails.
                     OleDbConnection connection = new OleDbConnection("Jet OLEDB:Global Partial Bulk Ops=2;Jet OLEDB:Registry Path=;Jet OLEDB:Database Locking Mode=1;Jet OLEDB:Database Password=;Data Source='SolmetixDemo.mdb';Password=;Jet OLEDB:Engine Type=5;Jet OLEDB:Global Bulk Transactions=1;Provider='Microsoft.Jet.OLEDB.4.0';Jet OLEDB:System database=;Jet OLEDB:SFP=False;Extended Properties=;Mode=Share Deny None;Jet OLEDB:New Database Password=;Jet OLEDB:Create System Database=False;Jet OLEDB:Don't Copy Locale on Compact=False;Jet OLEDB:Compact Without Replica Repair=False;User ID=Admin;Jet OLEDB:Encrypt Database=False");
                     connection.Open();
-                    string cmdText = "insert into Users (username, policy, fingertemplate) values (@edtUserName, @policy, @RegisterTemplate)";
-                    OleDbCommand command = new OleDbCommand(cmdText, connection);
-                    // OLE DB binds these parameters by position, not by name, so the order of the
-                    // AddWithValue calls must follow the order of the VALUES list.
-                    command.Parameters.AddWithValue("@edtUserName", this.edtUserName.Text);
-                    command.Parameters.AddWithValue("@policy", this.g_sFPVer);
-                    command.Parameters.AddWithValue("@RegisterTemplate", passString);
-                    int num2 = command.ExecuteNonQuery();
-                    connection.Close();
+                    try
+                    {
+                        string cmdText = "insert into Users (username, policy, fingertemplate) values (@edtUserName, @policy, @RegisterTemplate)";
+                        OleDbCommand command = new OleDbCommand(cmdText, connection);
+                        // OLE DB binds these parameters by position, not by name, so the order of the
+                        // AddWithValue calls must follow the order of the VALUES list.
+                        command.Parameters.AddWithValue("@edtUserName", this.edtUserName.Text);
+                        command.Parameters.AddWithValue("@policy", this.g_sFPVer);
+                        command.Parameters.AddWithValue("@RegisterTemplate", passString);
+                        int num2 = command.ExecuteNonQuery();
+                    }
+                    finally
+                    {
+                        connection.Close();
+                    }
                 }
             }
+            // The templates are saved once; the next capture enables OK again.
+            this.btnOK.Enabled = false;
             MessageBox.Show("Inserted  record");
             this.listBox1.Items.Add("Registered User : " + this.edtUserName.Text);
         }
@@ -655,27 +666,33 @@ namespace SOLMETIX_2._0
             this.listBox1.Items.Add("Matching Start  " + DateTime.Now.ToString("f"));
             OleDbConnection connection = new OleDbConnection("Jet OLEDB:Global Partial Bulk Ops=2;Jet OLEDB:Registry Path=;Jet OLEDB:Database Locking Mode=1;Jet OLEDB:Database Password=;Data Source='SolmetixDemo.mdb';Password=;Jet OLEDB:Engine Type=5;Jet OLEDB:Global Bulk Transactions=1;Provider='Microsoft.Jet.OLEDB.4.0';Jet OLEDB:System database=;Jet OLEDB:SFP=False;Extended Properties=;Mode=Share Deny None;Jet OLEDB:New Database Password=;Jet OLEDB:Create System Database=False;Jet OLEDB:Don't Copy Locale on Compact=False;Jet OLEDB:Compact Without Replica Repair=False;User ID=Admin;Jet OLEDB:Encrypt Database=False");
             connection.Open();
-            OleDbCommand command = new OleDbCommand("select * from users order by id", connection);
-            OleDbDataReader reader = command.ExecuteReader();
-            // Read is evaluated before the flag, so after a match one more row is advanced before
-            // the loop stops. That row is not compared.
-            while (reader.Read() && !flag)
+            try
             {
-                userId = reader["id"].ToString();
-                verifyTemplate = reader["fingertemplate"].ToString();
-                if (this.axSolmetixMain2.MatchFinger(verifyTemplate, sFgr))
+                OleDbCommand command = new OleDbCommand("select * from users order by id", connection);
+                OleDbDataReader reader = command.ExecuteReader();
+                // Read is evaluated before the flag, so after a match one more row is advanced before
+                // the loop stops. That row is not compared.
+                while (reader.Read() && !flag)
                 {
-                    flag = true;
-                    str3 = userId;
+                    userId = reader["id"].ToString();
+                    verifyTemplate = reader["fingertemplate"].ToString();
+                    if (this.axSolmetixMain2.MatchFinger(verifyTemplate, sFgr))
+                    {
+                        flag = true;
+                        str3 = userId;
+                    }
+                    else
+                    {
+                        userId = "";
+                        verifyTemplate = "";
+                    }
                 }
-                else
-                {
-                    userId = "";
-                    verifyTemplate = "";
-                }
+                reader.Close();
             }
-            reader.Close();
-            connection.Close();
+            finally
+            {
+                connection.Close();
+            }
             // The log shows the matched row id, or "False" when no row matched. This includes an
             // empty table.
             if (str3 == "")
@@ -694,13 +711,19 @@ namespace SOLMETIX_2._0
         }
 
         /// <summary>
-        /// Convert.ToInt32 throws on empty or non-numeric text, and in that case the threshold is
-        /// left unchanged.
+        /// Empty or non-numeric text is shown as an error, and the threshold is left unchanged.
         /// </summary>
         private void btnSet1to1_Click(object sender, EventArgs e)
         {
-            this.axSolmetixMain2.OneToOneThreshold = Convert.ToInt32(this.edt1to1.Text);
-            this.listBox1.Items.Add("Set OneToOneThreshold :" + this.edt1to1.Text + "  OK");
+            try
+            {
+                this.axSolmetixMain2.OneToOneThreshold = Convert.ToInt32(this.edt1to1.Text);
+                this.listBox1.Items.Add("Set OneToOneThreshold :" + this.edt1to1.Text + "  OK");
+            }
+            catch (FormatException exception)
+            {
+                MessageBox.Show(exception.Message);
+            }
         }
 
         private void cboSetLanguage_SelectedIndexChanged(object sender, EventArgs e)
@@ -791,7 +814,11 @@ namespace SOLMETIX_2._0
             }
             else
             {
-                this.OpenFileDialog1.ShowDialog();
+                // Cancelling the dialog registers nothing.
+                if (this.OpenFileDialog1.ShowDialog() != DialogResult.OK)
+                {
+                    return;
+                }
                 // txtDPI must hold an integer, or Convert.ToInt32 throws. An empty or null result
                 // means no template was extracted, and nothing is inserted.
                 string str = this.axSolmetixMain2.GetRegTemplateFromFile(this.OpenFileDialog1.FileName, Convert.ToInt32(this.txtDPI.Text));
@@ -810,13 +837,19 @@ namespace SOLMETIX_2._0
         {
             OleDbConnection connection = new OleDbConnection("Jet OLEDB:Global Partial Bulk Ops=2;Jet OLEDB:Registry Path=;Jet OLEDB:Database Locking Mode=1;Jet OLEDB:Database Password=;Data Source='SolmetixDemo.mdb';Password=;Jet OLEDB:Engine Type=5;Jet OLEDB:Global Bulk Transactions=1;Provider='Microsoft.Jet.OLEDB.4.0';Jet OLEDB:System database=;Jet OLEDB:SFP=False;Extended Properties=;Mode=Share Deny None;Jet OLEDB:New Database Password=;Jet OLEDB:Create System Database=False;Jet OLEDB:Don't Copy Locale on Compact=False;Jet OLEDB:Compact Without Replica Repair=False;User ID=Admin;Jet OLEDB:Encrypt Database=False");
             connection.Open();
-            string cmdText = "insert into Users (username, policy, fingertemplate) values (@edtUserName, @policy, @RegisterTemplate)";
-            OleDbCommand command = new OleDbCommand(cmdText, connection);
-            command.Parameters.AddWithValue("@edtUserName", this.edtUserName.Text);
-            command.Parameters.AddWithValue("@policy", this.g_sFPVer);
-            command.Parameters.AddWithValue("@RegisterTemplate", sFgr);
-            int num = command.ExecuteNonQuery();
-            connection.Close();
+            try
+            {
+                string cmdText = "insert into Users (username, policy, fingertemplate) values (@edtUserName, @policy, @RegisterTemplate)";
+                OleDbCommand command = new OleDbCommand(cmdText, connection);
+                command.Parameters.AddWithValue("@edtUserName", this.edtUserName.Text);
+                command.Parameters.AddWithValue("@policy", this.g_sFPVer);
+                command.Parameters.AddWithValue("@RegisterTemplate", sFgr);
+                int num = command.ExecuteNonQuery();
+            }
+            finally
+            {
+                connection.Close();
+            }
             MessageBox.Show("Inserted  record");
             this.listBox1.Items.Add("Registered User : " + this.edtUserName.Text);
         }
@@ -831,7 +864,11 @@ namespace SOLMETIX_2._0
             {
                 this.axSolmetixMain2.SetFPEngineVersion(10);
             }
-            this.OpenFileDialog1.ShowDialog();
+            // Cancelling the dialog verifies nothing.
+            if (this.OpenFileDialog1.ShowDialog() != DialogResult.OK)
+            {
+                return;
+            }
             // Verification from a file uses its own DPI box, txtDPI1, which defaults to 500,
             // separately from the registration box.
             string str = this.axSolmetixMain2.GetVerTemplateFromFile(this.OpenFileDialog1.FileName, Convert.ToInt32(this.txtDPI1.Text));
@@ -881,19 +918,20 @@ namespace SOLMETIX_2._0
         }
 
         /// <summary>
-        /// Every click creates a new buffer and overwrites FHandle. Only rows whose policy equals
-        /// the current engine version are added, each under its database id. A return of 0 from
-        /// AddRegTemplateToBuffer counts as a failure.
+        /// Every click frees the buffer of the last click, creates a new one and overwrites
+        /// FHandle. Only rows whose policy equals the current engine version are added, each under
+        /// its database id. A return of 0 from AddRegTemplateToBuffer counts as a failure.
         /// </summary>
         private void btnAddTempIntoBuffer_Click(object sender, EventArgs e)
         {
             string regfgr = "";
             this.axSolmetixMain2.InitSensor();
+            this.axSolmetixMain2.FreeBuffer(this.FHandle);
             this.FHandle = this.axSolmetixMain2.CreateBuffer();
             int num3 = 0;
+            OleDbConnection connection = new OleDbConnection("Jet OLEDB:Global Partial Bulk Ops=2;Jet OLEDB:Registry Path=;Jet OLEDB:Database Locking Mode=1;Jet OLEDB:Database Password=;Data Source='SolmetixDemo.mdb';Password=;Jet OLEDB:Engine Type=5;Jet OLEDB:Global Bulk Transactions=1;Provider='Microsoft.Jet.OLEDB.4.0';Jet OLEDB:System database=;Jet OLEDB:SFP=False;Extended Properties=;Mode=Share Deny None;Jet OLEDB:New Database Password=;Jet OLEDB:Create System Database=False;Jet OLEDB:Don't Copy Locale on Compact=False;Jet OLEDB:Compact Without Replica Repair=False;User ID=Admin;Jet OLEDB:Encrypt Database=False");
             try
             {
-                OleDbConnection connection = new OleDbConnection("Jet OLEDB:Global Partial Bulk Ops=2;Jet OLEDB:Registry Path=;Jet OLEDB:Database Locking Mode=1;Jet OLEDB:Database Password=;Data Source='SolmetixDemo.mdb';Password=;Jet OLEDB:Engine Type=5;Jet OLEDB:Global Bulk Transactions=1;Provider='Microsoft.Jet.OLEDB.4.0';Jet OLEDB:System database=;Jet OLEDB:SFP=False;Extended Properties=;Mode=Share Deny None;Jet OLEDB:New Database Password=;Jet OLEDB:Create System Database=False;Jet OLEDB:Don't Copy Locale on Compact=False;Jet OLEDB:Compact Without Replica Repair=False;User ID=Admin;Jet OLEDB:Encrypt Database=False");
                 connection.Open();
                 OleDbCommand command = new OleDbCommand("SELECT * FROM USERS WHERE POLICY = @policy", connection);
                 command.Parameters.AddWithValue("@policy", this.g_sFPVer);
@@ -915,24 +953,31 @@ namespace SOLMETIX_2._0
                     }
                 }
                 reader.Close();
+            }
+            catch (Exception exception)
+            {
+                MessageBox.Show(exception.Message);
+            }
+            finally
+            {
                 connection.Close();
             }
-            catch
-            {
-            }
-            // The list is cleared after the loop, so only the total count remains visible.
+            // The list is cleared after the loop, so only the total count remains visible. An
+            // error that ended the loop early has been shown.
             this.listBox1.Items.Clear();
             this.listBox1.Items.Add("Added Fingerprint to Buffer: " + num3.ToString());
         }
 
         /// <summary>
-        /// The result of GetVerTemplate is ignored, and VerifyTemplate is searched in the buffer
-        /// whatever it returns. -1 means no match. Any other value is the id the template was added
-        /// under.
+        /// Without a captured finger nothing is searched. -1 means no match. Any other value is the
+        /// id the template was added under.
         /// </summary>
         private void btnIdentifyFromBuffer_Click(object sender, EventArgs e)
         {
-            this.axSolmetixMain2.GetVerTemplate();
+            if (!this.axSolmetixMain2.GetVerTemplate())
+            {
+                return;
+            }
             int num = this.axSolmetixMain2.IdentificationTemplateFromBuffer(this.FHandle, this.axSolmetixMain2.VerifyTemplate);
             this.listBox1.Items.Add("--------------------------------------------------------------------------------");
             this.listBox1.Items.Add("Matching Start  " + DateTime.Now.ToString("f"));
@@ -957,7 +1002,7 @@ namespace SOLMETIX_2._0
         private void btnRegTempIntoBuffer_Click(object sender, EventArgs e)
         {
             string str = "";
-            OleDbConnection connection;
+            OleDbConnection connection = null;
             string s = "";
             string b;
             if (this.txtUsernameBuffer.Text == "")
@@ -998,7 +1043,7 @@ namespace SOLMETIX_2._0
                             this.lblFingerIndexResult.Text = Convert.ToString(this.axSolmetixMain2.FingerIndex);
                             b = this.axSolmetixMain2.RegisterTemplate;
                             // The typed id must parse as Int32, otherwise Convert throws and the
-                            // catch below swallows it.
+                            // catch below shows the error.
                             if (this.axSolmetixMain2.AddRegTemplateToBuffer(this.FHandle, Convert.ToInt32(s), b) == 0)
                             {
                                 this.listBox1.Items.Add("Register template into buffer failed!");
@@ -1009,10 +1054,14 @@ namespace SOLMETIX_2._0
                             }
                         }
                     }
-                    connection.Close();
                 }
-                catch
+                catch (Exception exception)
                 {
+                    MessageBox.Show(exception.Message);
+                }
+                finally
+                {
+                    connection?.Close();
                 }
             }
         }
@@ -1024,15 +1073,14 @@ namespace SOLMETIX_2._0
         private void btnRemoveIdFromBuffer_Click(object sender, EventArgs e)
         {
             int num = 0;
-            if (this.txtUserIdBuffer.Text == "")
+            // Empty or non-numeric text asks for the id again.
+            if (!int.TryParse(this.txtUserIdBuffer.Text, out num))
             {
                 MessageBox.Show("Please enter your user ID.");
                 this.txtUserIdBuffer.Focus();
             }
             else
             {
-                // Convert.ToInt32 throws on non-numeric text, and no handler catches it here.
-                num = Convert.ToInt32(this.txtUserIdBuffer.Text);
                 if (this.axSolmetixMain2.RemoveRegTemplateFromBuffer(this.FHandle, num) == 0)
                 {
                     this.listBox1.Items.Add("Remove ID from buffer failed!");

@@ -122,16 +122,18 @@ Public Class Form1
 
         SaveFileDialog1.DefaultExt = "jpg"
         SaveFileDialog1.Filter = "Jpeg files (*.jpg)|*.jpg|All files (*.*)|*.*"
-        SaveFileDialog1.ShowDialog()
-        axSolmetixMain1.SaveFingerTemplateAsJPG(SaveFileDialog1.FileName)
+        If SaveFileDialog1.ShowDialog() = DialogResult.OK Then
+            axSolmetixMain1.SaveFingerTemplateAsJPG(SaveFileDialog1.FileName)
+        End If
 
     End Sub
 
     Private Sub btnSaveBMP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveBMP.Click
         SaveFileDialog1.DefaultExt = "bmp"
         SaveFileDialog1.Filter = "BMP  files (*.bmp)|*.bmp|All files (*.*)|*.*"
-        SaveFileDialog1.ShowDialog()
-        axSolmetixMain1.SaveFingerTemplateAsBMP(SaveFileDialog1.FileName)
+        If SaveFileDialog1.ShowDialog() = DialogResult.OK Then
+            axSolmetixMain1.SaveFingerTemplateAsBMP(SaveFileDialog1.FileName)
+        End If
     End Sub
 
     Private Sub btnEncrypt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEncrypt.Click
@@ -150,10 +152,14 @@ Public Class Form1
     End Sub
 
     Private Sub btnSet1to1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSet1to1.Click
-        ' Convert.ToInt32 throws on empty or non-numeric text. The success line is only logged
-        ' once the set has returned.
-        axSolmetixMain1.OneToOneThreshold = Convert.ToInt32(txt1to1Threshold.Text)
-        listBox1.Items.Add("Set One To One Threshold: " + txt1to1Threshold.Text + " OK")
+        ' Empty or non-numeric text is shown as an error and leaves the threshold as it was. The
+        ' success line is only logged once the set has returned.
+        Try
+            axSolmetixMain1.OneToOneThreshold = Convert.ToInt32(txt1to1Threshold.Text)
+            listBox1.Items.Add("Set One To One Threshold: " + txt1to1Threshold.Text + " OK")
+        Catch ex As FormatException
+            MessageBox.Show(ex.Message)
+        End Try
 
     End Sub
 
@@ -247,6 +253,8 @@ Public Class Form1
                 Register(sTmpl)
             End If
         Next
+        ' The templates are saved once; the next capture enables OK again.
+        btnOK.Enabled = False
 
     End Sub
     Private Sub Verify(ByVal sFgr As String)
@@ -258,30 +266,32 @@ Public Class Form1
         Dim objConn As New OleDb.OleDbConnection("Jet OLEDB:Global Partial Bulk Ops=2;Jet OLEDB:Registry Path=;Jet OLEDB:Database Locking Mode=1;Jet OLEDB:Database Password=;Data Source='SolmetixDemo.mdb';Password=;Jet OLEDB:Engine Type=5;Jet OLEDB:Global Bulk Transactions=1;Provider='Microsoft.Jet.OLEDB.4.0';Jet OLEDB:System database=;Jet OLEDB:SFP=False;Extended Properties=;Mode=Share Deny None;Jet OLEDB:New Database Password=;Jet OLEDB:Create System Database=False;Jet OLEDB:Don't Copy Locale on Compact=False;Jet OLEDB:Compact Without Replica Repair=False;User ID=Admin;Jet OLEDB:Encrypt Database=False")
         Dim objCmd As OleDb.OleDbCommand
         objConn.Open()
+        Try
+            objCmd = New OleDb.OleDbCommand("select * from users where policy = @policy order by id", objConn)
+            ' Jet OLE DB binds parameters by position, not by name. The order of Parameters.Add must
+            ' follow the order of the placeholders in the SQL.
+            objCmd.Parameters.Add("@policy", OleDbType.Char).Value = g_sFPVer
+            Dim ocon As OleDbDataReader = objCmd.ExecuteReader()
 
-        objCmd = New OleDb.OleDbCommand("select * from users where policy = @policy order by id", objConn)
-        ' Jet OLE DB binds parameters by position, not by name. The order of Parameters.Add must
-        ' follow the order of the placeholders in the SQL.
-        objCmd.Parameters.Add("@policy", OleDbType.Char).Value = g_sFPVer
-        Dim ocon As OleDbDataReader = objCmd.ExecuteReader()
 
+            ' Rows are scanned in id order and the first match wins. With And, Read still runs once
+            ' more after a match, but the loop then exits.
+            Do While (ocon.Read() And bMatched = False)
+                ' Reads by ordinal under "select *". Index 1 must be the user name and 4 the template,
+                ' so changing the column order of the users table breaks matching.
+                Dim user As String = ocon(1)
+                Dim src As String = ocon(4)
+                If axSolmetixMain1.MatchFinger(src, sFgr) Then
+                    bMatched = True
+                    elvis = user
+                End If
 
-        ' Rows are scanned in id order and the first match wins. With And, Read still runs once
-        ' more after a match, but the loop then exits.
-        Do While (ocon.Read() And bMatched = False)
-            ' Reads by ordinal under "select *". Index 1 must be the user name and 4 the template,
-            ' so changing the column order of the users table breaks matching.
-            Dim user As String = ocon(1)
-            Dim src As String = ocon(4)
-            If axSolmetixMain1.MatchFinger(src, sFgr) Then
-                bMatched = True
-                elvis = user
-            End If
+            Loop
 
-        Loop
-
-        ocon.Close()
-        objConn.Close()
+            ocon.Close()
+        Finally
+            objConn.Close()
+        End Try
         ' An empty result becomes "False" for the log, so a user whose stored name is empty also
         ' shows as not verified.
         If elvis = "" Then
@@ -298,14 +308,17 @@ Public Class Form1
         Dim iRet As Integer
         Dim strInsert As String = "insert into Users (username, fingertemplate, policy) values (@edtUserName, @RegisterTemplate, @policy)"
 
-        objCmd = New OleDb.OleDbCommand(strInsert, objConn)
-        ' These three adds must stay in the same order as the columns in the insert. The "@Policy"
-        ' spelling does not matter because binding is positional.
-        objCmd.Parameters.Add("@edtUserName", OleDbType.Char).Value = txtUsername.Text
-        objCmd.Parameters.Add("@RegisterTemplate", OleDbType.Char).Value = sFgr
-        objCmd.Parameters.Add("@Policy", OleDbType.Char).Value = g_sFPVer
-        iRet = objCmd.ExecuteNonQuery()
-        objConn.Close()
+        Try
+            objCmd = New OleDb.OleDbCommand(strInsert, objConn)
+            ' These three adds must stay in the same order as the columns in the insert. The "@Policy"
+            ' spelling does not matter because binding is positional.
+            objCmd.Parameters.Add("@edtUserName", OleDbType.Char).Value = txtUsername.Text
+            objCmd.Parameters.Add("@RegisterTemplate", OleDbType.Char).Value = sFgr
+            objCmd.Parameters.Add("@Policy", OleDbType.Char).Value = g_sFPVer
+            iRet = objCmd.ExecuteNonQuery()
+        Finally
+            objConn.Close()
+        End Try
         MessageBox.Show("Inserted  record")
         listBox1.Items.Add("Registered User : " + txtUsername.Text)
     End Sub
@@ -316,9 +329,10 @@ Public Class Form1
         Else
             axSolmetixMain1.SetFPEngineVersion(10)
         End If
-        ' The dialog result is not checked. Cancelling leaves FileName at its last value, which is
-        ' initially "OpenFileDialog1", so only an empty template stops the verify.
-        OpenFileDialog1.ShowDialog()
+        ' Cancelling the dialog verifies nothing.
+        If OpenFileDialog1.ShowDialog() <> DialogResult.OK Then
+            Exit Sub
+        End If
         ' Verify uses the DPI in txtDPI1 (500 by default), while registration from file uses
         ' txtDPI (600 by default).
         Dim retVerTplFFile As String = axSolmetixMain1.GetVerTemplateFromFile(OpenFileDialog1.FileName, Convert.ToInt32(txtDPI1.Text))
@@ -340,7 +354,9 @@ Public Class Form1
             MessageBox.Show("Please enter your username")
             Exit Sub
         End If
-        OpenFileDialog1.ShowDialog()
+        If OpenFileDialog1.ShowDialog() <> DialogResult.OK Then
+            Exit Sub
+        End If
         Dim retRegTplFFile As String = axSolmetixMain1.GetRegTemplateFromFile(OpenFileDialog1.FileName, Convert.ToInt32(txtDPI.Text))
         If Not String.IsNullOrEmpty(retRegTplFFile) Then
             Register(retRegTplFFile)
@@ -350,14 +366,16 @@ Public Class Form1
 
     Private Sub btnAddTempBuffer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddTempBuffer.Click
         axSolmetixMain1.InitSensor()
-        ' Each press creates a new buffer and replaces FHandle. Rows are keyed by their id column.
+        ' Each press frees the buffer of the last press, creates a new one and replaces FHandle.
+        ' Rows are keyed by their id column.
+        axSolmetixMain1.FreeBuffer(FHandle)
         FHandle = axSolmetixMain1.CreateBuffer
 
         Dim iCount As Integer = 0
 
+        Dim objConn As New OleDb.OleDbConnection("Jet OLEDB:Global Partial Bulk Ops=2;Jet OLEDB:Registry Path=;Jet OLEDB:Database Locking Mode=1;Jet OLEDB:Database Password=;Data Source='SolmetixDemo.mdb';Password=;Jet OLEDB:Engine Type=5;Jet OLEDB:Global Bulk Transactions=1;Provider='Microsoft.Jet.OLEDB.4.0';Jet OLEDB:System database=;Jet OLEDB:SFP=False;Extended Properties=;Mode=Share Deny None;Jet OLEDB:New Database Password=;Jet OLEDB:Create System Database=False;Jet OLEDB:Don't Copy Locale on Compact=False;Jet OLEDB:Compact Without Replica Repair=False;User ID=Admin;Jet OLEDB:Encrypt Database=False")
         Try
             Dim iRet As Integer
-            Dim objConn As New OleDb.OleDbConnection("Jet OLEDB:Global Partial Bulk Ops=2;Jet OLEDB:Registry Path=;Jet OLEDB:Database Locking Mode=1;Jet OLEDB:Database Password=;Data Source='SolmetixDemo.mdb';Password=;Jet OLEDB:Engine Type=5;Jet OLEDB:Global Bulk Transactions=1;Provider='Microsoft.Jet.OLEDB.4.0';Jet OLEDB:System database=;Jet OLEDB:SFP=False;Extended Properties=;Mode=Share Deny None;Jet OLEDB:New Database Password=;Jet OLEDB:Create System Database=False;Jet OLEDB:Don't Copy Locale on Compact=False;Jet OLEDB:Compact Without Replica Repair=False;User ID=Admin;Jet OLEDB:Encrypt Database=False")
             Dim objCmd As OleDb.OleDbCommand
             objConn.Open()
             objCmd = New OleDb.OleDbCommand("SELECT * FROM USERS WHERE POLICY = @policy", objConn)
@@ -377,21 +395,26 @@ Public Class Form1
                 End If
             Loop
             ocon.Close()
+
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        Finally
             objConn.Close()
-
-        Catch
-
         End Try
 
         ' Clearing here also removes the per-user failure lines written in the loop. If an
-        ' exception ends the loop early, the count covers only the rows added before it.
+        ' exception ends the loop early, it is shown, and the count covers only the rows added
+        ' before it.
         listBox1.Items.Clear()
         listBox1.Items.Add("Added Fingerprint to Buffer: " + iCount.ToString)
 
     End Sub
 
     Private Sub btnIdentificationBuffer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnIdentificationBuffer.Click
-        axSolmetixMain1.GetVerTemplate()
+        ' Without a captured finger nothing is identified.
+        If Not axSolmetixMain1.GetVerTemplate() Then
+            Exit Sub
+        End If
         Dim sTmpl As String = axSolmetixMain1.VerifyTemplate
 
 
@@ -411,7 +434,7 @@ Public Class Form1
     End Sub
 
     Private Sub btnRegisterTempBuffer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRegisterTempBuffer.Click
-        Dim objConn As OleDb.OleDbConnection
+        Dim objConn As OleDb.OleDbConnection = Nothing
         Dim objCmd As OleDb.OleDbCommand
         Dim ocon As OleDbDataReader
         Dim iD As Integer
@@ -433,7 +456,9 @@ Public Class Form1
 
                     iD = ocon("id")
 
-                    If iD = txtUsernameBuffer.Text Then
+                    ' The typed text is read as the id that the buffer add below takes. Text that is
+                    ' no number is shown as an error by the Catch.
+                    If iD = Convert.ToInt32(txtUsernameBuffer.Text) Then
                         iD1 = "duplicate"
                     End If
 
@@ -461,13 +486,14 @@ Public Class Form1
                         Else
                             listBox1.Items.Add("Register template into buffer succesful!")
                         End If
-                        objConn.Close()
 
                     End If
                 End If
 
-            Catch
-
+            Catch ex As Exception
+                MessageBox.Show(ex.Message)
+            Finally
+                objConn?.Close()
             End Try
         End If
     End Sub
@@ -478,13 +504,13 @@ Public Class Form1
     End Sub
 
     Private Sub btnRemoveIDBuffer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveIDBuffer.Click
-        If txtUserIDBuffer.Text = "" Then
+        ' Empty or non-numeric text asks for the id again.
+        Dim iD As Integer
+        If Not Integer.TryParse(txtUserIDBuffer.Text, iD) Then
             MessageBox.Show("Please enter your user ID.")
             txtUserIDBuffer.Focus()
         Else
-            ' Convert.ToInt32 throws on non-numeric text. A return of 0 from the remove call means
-            ' failure.
-            Dim iD As Integer = Convert.ToInt32(txtUserIDBuffer.Text)
+            ' A return of 0 from the remove call means failure.
             Dim iRet As Integer = axSolmetixMain1.RemoveRegTemplateFromBuffer(FHandle, iD)
             If iRet = 0 Then
                 listBox1.Items.Add("Remove ID from buffer failed!")
