@@ -819,12 +819,19 @@ namespace SOLMETIX_2._0
                 {
                     return;
                 }
-                // txtDPI must hold an integer, or Convert.ToInt32 throws. An empty or null result
-                // means no template was extracted, and nothing is inserted.
-                string str = this.axSolmetixMain2.GetRegTemplateFromFile(this.OpenFileDialog1.FileName, Convert.ToInt32(this.txtDPI.Text));
-                if (!string.IsNullOrEmpty(str))
+                // txtDPI must hold an integer, or Convert.ToInt32 throws and the error is shown. An
+                // empty or null result means no template was extracted, and nothing is inserted.
+                try
                 {
-                    this.Register(str);
+                    string str = this.axSolmetixMain2.GetRegTemplateFromFile(this.OpenFileDialog1.FileName, Convert.ToInt32(this.txtDPI.Text));
+                    if (!string.IsNullOrEmpty(str))
+                    {
+                        this.Register(str);
+                    }
+                }
+                catch (FormatException exception)
+                {
+                    MessageBox.Show(exception.Message);
                 }
             }
         }
@@ -870,11 +877,18 @@ namespace SOLMETIX_2._0
                 return;
             }
             // Verification from a file uses its own DPI box, txtDPI1, which defaults to 500,
-            // separately from the registration box.
-            string str = this.axSolmetixMain2.GetVerTemplateFromFile(this.OpenFileDialog1.FileName, Convert.ToInt32(this.txtDPI1.Text));
-            if (!string.IsNullOrEmpty(str))
+            // separately from the registration box. A DPI that is no number is shown as an error.
+            try
             {
-                this.Verify(str);
+                string str = this.axSolmetixMain2.GetVerTemplateFromFile(this.OpenFileDialog1.FileName, Convert.ToInt32(this.txtDPI1.Text));
+                if (!string.IsNullOrEmpty(str))
+                {
+                    this.Verify(str);
+                }
+            }
+            catch (FormatException exception)
+            {
+                MessageBox.Show(exception.Message);
             }
         }
 

@@ -334,11 +334,15 @@ Public Class Form1
             Exit Sub
         End If
         ' Verify uses the DPI in txtDPI1 (500 by default), while registration from file uses
-        ' txtDPI (600 by default).
-        Dim retVerTplFFile As String = axSolmetixMain1.GetVerTemplateFromFile(OpenFileDialog1.FileName, Convert.ToInt32(txtDPI1.Text))
-        If Not String.IsNullOrEmpty(retVerTplFFile) Then
-            Verify(retVerTplFFile)
-        End If
+        ' txtDPI (600 by default). A DPI that is no number is shown as an error.
+        Try
+            Dim retVerTplFFile As String = axSolmetixMain1.GetVerTemplateFromFile(OpenFileDialog1.FileName, Convert.ToInt32(txtDPI1.Text))
+            If Not String.IsNullOrEmpty(retVerTplFFile) Then
+                Verify(retVerTplFFile)
+            End If
+        Catch ex As FormatException
+            MessageBox.Show(ex.Message)
+        End Try
 
 
     End Sub
@@ -357,11 +361,15 @@ Public Class Form1
         If OpenFileDialog1.ShowDialog() <> DialogResult.OK Then
             Exit Sub
         End If
-        Dim retRegTplFFile As String = axSolmetixMain1.GetRegTemplateFromFile(OpenFileDialog1.FileName, Convert.ToInt32(txtDPI.Text))
-        If Not String.IsNullOrEmpty(retRegTplFFile) Then
-            Register(retRegTplFFile)
+        Try
+            Dim retRegTplFFile As String = axSolmetixMain1.GetRegTemplateFromFile(OpenFileDialog1.FileName, Convert.ToInt32(txtDPI.Text))
+            If Not String.IsNullOrEmpty(retRegTplFFile) Then
+                Register(retRegTplFFile)
 
-        End If
+            End If
+        Catch ex As FormatException
+            MessageBox.Show(ex.Message)
+        End Try
     End Sub
 
     Private Sub btnAddTempBuffer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddTempBuffer.Click
