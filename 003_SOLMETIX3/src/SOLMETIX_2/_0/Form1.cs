@@ -571,8 +571,7 @@ namespace SOLMETIX_2._0
             this.axSolmetixMain2.CheckFinger = "0000000000";
             if (this.axSolmetixMain2.Register())
             {
-                int num = this.axSolmetixMain2.FingerIndex;
-                this.lblFingerIndexResult.Text = Convert.ToString(num);
+                this.lblFingerIndexResult.Text = Convert.ToString(this.axSolmetixMain2.FingerIndex);
                 MessageBox.Show("Please enter your username");
                 this.edtUserName.Focus();
                 this.btnOK.Enabled = true;
@@ -590,8 +589,8 @@ namespace SOLMETIX_2._0
         {
             for (int k = 1; k <= 10; k++)
             {
-                string passString = this.axSolmetixMain2.GetRegFingerTemplate(k);
-                if (passString != null)
+                string regTemplate = this.axSolmetixMain2.GetRegFingerTemplate(k);
+                if (regTemplate != null)
                 {
                     // Each row opens and closes its own connection, also when the insert fails.
                     OleDbConnection connection = new OleDbConnection("Jet OLEDB:Global Partial Bulk Ops=2;Jet OLEDB:Registry Path=;Jet OLEDB:Database Locking Mode=1;Jet OLEDB:Database Password=;Data Source='SolmetixDemo.mdb';Password=;Jet OLEDB:Engine Type=5;Jet OLEDB:Global Bulk Transactions=1;Provider='Microsoft.Jet.OLEDB.4.0';Jet OLEDB:System database=;Jet OLEDB:SFP=False;Extended Properties=;Mode=Share Deny None;Jet OLEDB:New Database Password=;Jet OLEDB:Create System Database=False;Jet OLEDB:Don't Copy Locale on Compact=False;Jet OLEDB:Compact Without Replica Repair=False;User ID=Admin;Jet OLEDB:Encrypt Database=False");
@@ -604,8 +603,8 @@ namespace SOLMETIX_2._0
                         // AddWithValue calls must follow the order of the VALUES list.
                         command.Parameters.AddWithValue("@edtUserName", this.edtUserName.Text);
                         command.Parameters.AddWithValue("@policy", this.g_sFPVer);
-                        command.Parameters.AddWithValue("@RegisterTemplate", passString);
-                        int num2 = command.ExecuteNonQuery();
+                        command.Parameters.AddWithValue("@RegisterTemplate", regTemplate);
+                        command.ExecuteNonQuery();
                     }
                     finally
                     {
@@ -659,10 +658,10 @@ namespace SOLMETIX_2._0
         /// </summary>
         private void Verify(string sFgr)
         {
-            string verifyTemplate = "";
+            string regTemplate = "";
             string userId = "";
-            string str3 = "";
-            bool flag = false;
+            string matchedId = "";
+            bool matched = false;
             this.listBox1.Items.Add("Matching Start  " + DateTime.Now.ToString("f"));
             OleDbConnection connection = new OleDbConnection("Jet OLEDB:Global Partial Bulk Ops=2;Jet OLEDB:Registry Path=;Jet OLEDB:Database Locking Mode=1;Jet OLEDB:Database Password=;Data Source='SolmetixDemo.mdb';Password=;Jet OLEDB:Engine Type=5;Jet OLEDB:Global Bulk Transactions=1;Provider='Microsoft.Jet.OLEDB.4.0';Jet OLEDB:System database=;Jet OLEDB:SFP=False;Extended Properties=;Mode=Share Deny None;Jet OLEDB:New Database Password=;Jet OLEDB:Create System Database=False;Jet OLEDB:Don't Copy Locale on Compact=False;Jet OLEDB:Compact Without Replica Repair=False;User ID=Admin;Jet OLEDB:Encrypt Database=False");
             connection.Open();
@@ -672,19 +671,19 @@ namespace SOLMETIX_2._0
                 OleDbDataReader reader = command.ExecuteReader();
                 // Read is evaluated before the flag, so after a match one more row is advanced before
                 // the loop stops. That row is not compared.
-                while (reader.Read() && !flag)
+                while (reader.Read() && !matched)
                 {
                     userId = reader["id"].ToString();
-                    verifyTemplate = reader["fingertemplate"].ToString();
-                    if (this.axSolmetixMain2.MatchFinger(verifyTemplate, sFgr))
+                    regTemplate = reader["fingertemplate"].ToString();
+                    if (this.axSolmetixMain2.MatchFinger(regTemplate, sFgr))
                     {
-                        flag = true;
-                        str3 = userId;
+                        matched = true;
+                        matchedId = userId;
                     }
                     else
                     {
                         userId = "";
-                        verifyTemplate = "";
+                        regTemplate = "";
                     }
                 }
                 reader.Close();
@@ -695,19 +694,17 @@ namespace SOLMETIX_2._0
             }
             // The log shows the matched row id, or "False" when no row matched. This includes an
             // empty table.
-            if (str3 == "")
-                str3 = "False";
-            this.listBox1.Items.Add("Verified :" + str3);
+            if (matchedId == "")
+                matchedId = "False";
+            this.listBox1.Items.Add("Verified :" + matchedId);
             this.listBox1.Items.Add("Matching End  " + DateTime.Now.ToString("f"));
             this.listBox1.Items.Add("--------------------------------------------------------------------------------");
         }
 
         private void btnGet1to1_Click(object sender, EventArgs e)
         {
-            string str;
             this.edt1to1.Text = Convert.ToString(this.axSolmetixMain2.OneToOneThreshold);
-            str = "OneToOneThreshold :" + this.edt1to1.Text;
-            this.listBox1.Items.Add(str);
+            this.listBox1.Items.Add("OneToOneThreshold :" + this.edt1to1.Text);
         }
 
         /// <summary>
@@ -823,10 +820,10 @@ namespace SOLMETIX_2._0
                 // empty or null result means no template was extracted, and nothing is inserted.
                 try
                 {
-                    string str = this.axSolmetixMain2.GetRegTemplateFromFile(this.OpenFileDialog1.FileName, Convert.ToInt32(this.txtDPI.Text));
-                    if (!string.IsNullOrEmpty(str))
+                    string regTemplate = this.axSolmetixMain2.GetRegTemplateFromFile(this.OpenFileDialog1.FileName, Convert.ToInt32(this.txtDPI.Text));
+                    if (!string.IsNullOrEmpty(regTemplate))
                     {
-                        this.Register(str);
+                        this.Register(regTemplate);
                     }
                 }
                 catch (FormatException exception)
@@ -851,7 +848,7 @@ namespace SOLMETIX_2._0
                 command.Parameters.AddWithValue("@edtUserName", this.edtUserName.Text);
                 command.Parameters.AddWithValue("@policy", this.g_sFPVer);
                 command.Parameters.AddWithValue("@RegisterTemplate", sFgr);
-                int num = command.ExecuteNonQuery();
+                command.ExecuteNonQuery();
             }
             finally
             {
@@ -880,10 +877,10 @@ namespace SOLMETIX_2._0
             // separately from the registration box. A DPI that is no number is shown as an error.
             try
             {
-                string str = this.axSolmetixMain2.GetVerTemplateFromFile(this.OpenFileDialog1.FileName, Convert.ToInt32(this.txtDPI1.Text));
-                if (!string.IsNullOrEmpty(str))
+                string verTemplate = this.axSolmetixMain2.GetVerTemplateFromFile(this.OpenFileDialog1.FileName, Convert.ToInt32(this.txtDPI1.Text));
+                if (!string.IsNullOrEmpty(verTemplate))
                 {
-                    this.Verify(str);
+                    this.Verify(verTemplate);
                 }
             }
             catch (FormatException exception)
@@ -942,7 +939,7 @@ namespace SOLMETIX_2._0
             this.axSolmetixMain2.InitSensor();
             this.axSolmetixMain2.FreeBuffer(this.FHandle);
             this.FHandle = this.axSolmetixMain2.CreateBuffer();
-            int num3 = 0;
+            int addedCount = 0;
             OleDbConnection connection = new OleDbConnection("Jet OLEDB:Global Partial Bulk Ops=2;Jet OLEDB:Registry Path=;Jet OLEDB:Database Locking Mode=1;Jet OLEDB:Database Password=;Data Source='SolmetixDemo.mdb';Password=;Jet OLEDB:Engine Type=5;Jet OLEDB:Global Bulk Transactions=1;Provider='Microsoft.Jet.OLEDB.4.0';Jet OLEDB:System database=;Jet OLEDB:SFP=False;Extended Properties=;Mode=Share Deny None;Jet OLEDB:New Database Password=;Jet OLEDB:Create System Database=False;Jet OLEDB:Don't Copy Locale on Compact=False;Jet OLEDB:Compact Without Replica Repair=False;User ID=Admin;Jet OLEDB:Encrypt Database=False");
             try
             {
@@ -954,16 +951,15 @@ namespace SOLMETIX_2._0
                 {
                     // The id column must convert to Int32, because it becomes the buffer key that
                     // identification returns.
-                    int num2 = Convert.ToInt32(reader["id"].ToString());
+                    int userId = Convert.ToInt32(reader["id"].ToString());
                     regfgr = reader["fingertemplate"].ToString();
-                    int num = this.axSolmetixMain2.AddRegTemplateToBuffer(this.FHandle, num2, regfgr);
-                    if (num == 0)
+                    if (this.axSolmetixMain2.AddRegTemplateToBuffer(this.FHandle, userId, regfgr) == 0)
                     {
-                        this.listBox1.Items.Add("Add User " + Convert.ToString(num2) + " failed");
+                        this.listBox1.Items.Add("Add User " + Convert.ToString(userId) + " failed");
                     }
                     else
                     {
-                        num3++;
+                        addedCount++;
                     }
                 }
                 reader.Close();
@@ -979,7 +975,7 @@ namespace SOLMETIX_2._0
             // The list is cleared after the loop, so only the total count remains visible. An
             // error that ended the loop early has been shown.
             this.listBox1.Items.Clear();
-            this.listBox1.Items.Add("Added Fingerprint to Buffer: " + num3.ToString());
+            this.listBox1.Items.Add("Added Fingerprint to Buffer: " + addedCount.ToString());
         }
 
         /// <summary>
@@ -992,12 +988,12 @@ namespace SOLMETIX_2._0
             {
                 return;
             }
-            int num = this.axSolmetixMain2.IdentificationTemplateFromBuffer(this.FHandle, this.axSolmetixMain2.VerifyTemplate);
+            int userId = this.axSolmetixMain2.IdentificationTemplateFromBuffer(this.FHandle, this.axSolmetixMain2.VerifyTemplate);
             this.listBox1.Items.Add("--------------------------------------------------------------------------------");
             this.listBox1.Items.Add("Matching Start  " + DateTime.Now.ToString("f"));
-            if (num != -1)
+            if (userId != -1)
             {
-                this.listBox1.Items.Add("Verified Fingerprint: " + num.ToString());
+                this.listBox1.Items.Add("Verified Fingerprint: " + userId.ToString());
             }
             else
             {
@@ -1015,10 +1011,10 @@ namespace SOLMETIX_2._0
         /// </summary>
         private void btnRegTempIntoBuffer_Click(object sender, EventArgs e)
         {
-            string str = "";
+            string duplicateId = "";
             OleDbConnection connection = null;
-            string s = "";
-            string b;
+            string userId = "";
+            string regTemplate;
             if (this.txtUsernameBuffer.Text == "")
             {
                 MessageBox.Show("Please enter your user name.");
@@ -1037,28 +1033,28 @@ namespace SOLMETIX_2._0
                     // buffer are not checked.
                     while (reader.Read())
                     {
-                        s = reader["id"].ToString();
-                        if (s == this.txtUsernameBuffer.Text)
+                        userId = reader["id"].ToString();
+                        if (userId == this.txtUsernameBuffer.Text)
                         {
-                            str = this.txtUsernameBuffer.Text;
+                            duplicateId = this.txtUsernameBuffer.Text;
                         }
                     }
-                    if (str != "")
+                    if (duplicateId != "")
                     {
                         MessageBox.Show("Duplicate User ID. Please insert others ID.");
                     }
                     else
                     {
-                        s = this.txtUsernameBuffer.Text;
+                        userId = this.txtUsernameBuffer.Text;
                         this.axSolmetixMain2.IsAutoRegister = true;
                         this.axSolmetixMain2.CheckFinger = "1000000000";
-                        if (this.axSolmetixMain2.Register() && (s != ""))
+                        if (this.axSolmetixMain2.Register() && (userId != ""))
                         {
                             this.lblFingerIndexResult.Text = Convert.ToString(this.axSolmetixMain2.FingerIndex);
-                            b = this.axSolmetixMain2.RegisterTemplate;
+                            regTemplate = this.axSolmetixMain2.RegisterTemplate;
                             // The typed id must parse as Int32, otherwise Convert throws and the
                             // catch below shows the error.
-                            if (this.axSolmetixMain2.AddRegTemplateToBuffer(this.FHandle, Convert.ToInt32(s), b) == 0)
+                            if (this.axSolmetixMain2.AddRegTemplateToBuffer(this.FHandle, Convert.ToInt32(userId), regTemplate) == 0)
                             {
                                 this.listBox1.Items.Add("Register template into buffer failed!");
                             }
@@ -1086,16 +1082,16 @@ namespace SOLMETIX_2._0
         /// </summary>
         private void btnRemoveIdFromBuffer_Click(object sender, EventArgs e)
         {
-            int num = 0;
+            int userId = 0;
             // Empty or non-numeric text asks for the id again.
-            if (!int.TryParse(this.txtUserIdBuffer.Text, out num))
+            if (!int.TryParse(this.txtUserIdBuffer.Text, out userId))
             {
                 MessageBox.Show("Please enter your user ID.");
                 this.txtUserIdBuffer.Focus();
             }
             else
             {
-                if (this.axSolmetixMain2.RemoveRegTemplateFromBuffer(this.FHandle, num) == 0)
+                if (this.axSolmetixMain2.RemoveRegTemplateFromBuffer(this.FHandle, userId) == 0)
                 {
                     this.listBox1.Items.Add("Remove ID from buffer failed!");
                 }
