@@ -189,13 +189,12 @@ Public Class Form1
         ' 0 is success, 1 means the driver is missing and 2 means no sensor. Any other code shows
         ' no message.
         Dim ret As Integer = axSolmetixMain1.InitSensor()
-        Dim con As String = ret.ToString
-        Select Case con
-            Case "0"
+        Select Case ret
+            Case 0
                 MessageBox.Show("Success", "SOLMETIX 3.0", MessageBoxButtons.OK, MessageBoxIcon.Information)
-            Case "1"
+            Case 1
                 MessageBox.Show("Not install driver", "SOLMETIX 3.0", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Case "2"
+            Case 2
                 MessageBox.Show("Not connect sensor", "SOLMETIX 3.0", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Select
 
@@ -258,7 +257,7 @@ Public Class Form1
 
     End Sub
     Private Sub Verify(ByVal sFgr As String)
-        Dim elvis As String = ""
+        Dim matchedUser As String = ""
         Dim bMatched As Boolean = False
         listBox1.Items.Add("Matching Start  " + DateTime.Now.ToString("f"))
         ' Data Source is a relative path, so the .mdb is looked up from the current working
@@ -271,33 +270,33 @@ Public Class Form1
             ' Jet OLE DB binds parameters by position, not by name. The order of Parameters.Add must
             ' follow the order of the placeholders in the SQL.
             objCmd.Parameters.Add("@policy", OleDbType.Char).Value = g_sFPVer
-            Dim ocon As OleDbDataReader = objCmd.ExecuteReader()
+            Dim objReader As OleDbDataReader = objCmd.ExecuteReader()
 
 
             ' Rows are scanned in id order and the first match wins. With And, Read still runs once
             ' more after a match, but the loop then exits.
-            Do While (ocon.Read() And bMatched = False)
+            Do While (objReader.Read() And bMatched = False)
                 ' Reads by ordinal under "select *". Index 1 must be the user name and 4 the template,
                 ' so changing the column order of the users table breaks matching.
-                Dim user As String = ocon(1)
-                Dim src As String = ocon(4)
+                Dim user As String = objReader(1)
+                Dim src As String = objReader(4)
                 If axSolmetixMain1.MatchFinger(src, sFgr) Then
                     bMatched = True
-                    elvis = user
+                    matchedUser = user
                 End If
 
             Loop
 
-            ocon.Close()
+            objReader.Close()
         Finally
             objConn.Close()
         End Try
         ' An empty result becomes "False" for the log, so a user whose stored name is empty also
         ' shows as not verified.
-        If elvis = "" Then
-            elvis = "False"
+        If matchedUser = "" Then
+            matchedUser = "False"
         End If
-        listBox1.Items.Add("Verified :" + elvis)
+        listBox1.Items.Add("Verified :" + matchedUser)
         listBox1.Items.Add("Matching End  " & FormatDateTime(DateTime.Now, DateFormat.GeneralDate))
         listBox1.Items.Add("--------------------------------------------------------------------------------")
     End Sub
@@ -305,7 +304,6 @@ Public Class Form1
         Dim objConn As New OleDb.OleDbConnection("Jet OLEDB:Global Partial Bulk Ops=2;Jet OLEDB:Registry Path=;Jet OLEDB:Database Locking Mode=1;Jet OLEDB:Database Password=;Data Source='SolmetixDemo.mdb';Password=;Jet OLEDB:Engine Type=5;Jet OLEDB:Global Bulk Transactions=1;Provider='Microsoft.Jet.OLEDB.4.0';Jet OLEDB:System database=;Jet OLEDB:SFP=False;Extended Properties=;Mode=Share Deny None;Jet OLEDB:New Database Password=;Jet OLEDB:Create System Database=False;Jet OLEDB:Don't Copy Locale on Compact=False;Jet OLEDB:Compact Without Replica Repair=False;User ID=Admin;Jet OLEDB:Encrypt Database=False")
         Dim objCmd As OleDb.OleDbCommand
         objConn.Open()
-        Dim iRet As Integer
         Dim strInsert As String = "insert into Users (username, fingertemplate, policy) values (@edtUserName, @RegisterTemplate, @policy)"
 
         Try
@@ -315,7 +313,7 @@ Public Class Form1
             objCmd.Parameters.Add("@edtUserName", OleDbType.Char).Value = txtUsername.Text
             objCmd.Parameters.Add("@RegisterTemplate", OleDbType.Char).Value = sFgr
             objCmd.Parameters.Add("@Policy", OleDbType.Char).Value = g_sFPVer
-            iRet = objCmd.ExecuteNonQuery()
+            objCmd.ExecuteNonQuery()
         Finally
             objConn.Close()
         End Try
@@ -388,10 +386,10 @@ Public Class Form1
             objConn.Open()
             objCmd = New OleDb.OleDbCommand("SELECT * FROM USERS WHERE POLICY = @policy", objConn)
             objCmd.Parameters.Add("@policy", OleDbType.Char).Value = g_sFPVer
-            Dim ocon As OleDbDataReader = objCmd.ExecuteReader
-            Do While ocon.Read()
-                Dim iD As Integer = ocon("id")
-                Dim src As String = ocon("fingertemplate")
+            Dim objReader As OleDbDataReader = objCmd.ExecuteReader
+            Do While objReader.Read()
+                Dim iD As Integer = objReader("id")
+                Dim src As String = objReader("fingertemplate")
 
                 iRet = axSolmetixMain1.AddRegTemplateToBuffer(FHandle, iD, src)
 
@@ -402,7 +400,7 @@ Public Class Form1
                     iCount = iCount + 1
                 End If
             Loop
-            ocon.Close()
+            objReader.Close()
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
@@ -444,9 +442,9 @@ Public Class Form1
     Private Sub btnRegisterTempBuffer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRegisterTempBuffer.Click
         Dim objConn As OleDb.OleDbConnection = Nothing
         Dim objCmd As OleDb.OleDbCommand
-        Dim ocon As OleDbDataReader
+        Dim objReader As OleDbDataReader
         Dim iD As Integer
-        Dim iD1 As String = ""
+        Dim sDuplicate As String = ""
 
         If txtUsernameBuffer.Text = "" Then
             MessageBox.Show("Please enter your user name.")
@@ -458,22 +456,22 @@ Public Class Form1
 
 
                 objCmd = New OleDb.OleDbCommand("select id from users", objConn)
-                ocon = objCmd.ExecuteReader()
+                objReader = objCmd.ExecuteReader()
 
-                Do While ocon.Read()
+                Do While objReader.Read()
 
-                    iD = ocon("id")
+                    iD = objReader("id")
 
                     ' The typed text is read as the id that the buffer add below takes. Text that is
                     ' no number is shown as an error by the Catch.
                     If iD = Convert.ToInt32(txtUsernameBuffer.Text) Then
-                        iD1 = "duplicate"
+                        sDuplicate = "duplicate"
                     End If
 
                 Loop
 
 
-                If Not String.IsNullOrEmpty(iD1) = True Then
+                If Not String.IsNullOrEmpty(sDuplicate) = True Then
                     MessageBox.Show("Duplicate User ID. Please insert others ID.")
                 Else
                     axSolmetixMain1.IsAutoRegister = True
