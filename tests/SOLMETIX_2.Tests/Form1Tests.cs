@@ -56,7 +56,7 @@ namespace SOLMETIX_2.Tests
         {
             using (Window window = new Window())
             {
-                window.Click("rbdten");
+                window.Click("rdbten");
                 RegisterFromFile(window, "ten", window.Image(1));
                 window.Click("rdbnine");
                 RegisterFromFile(window, "nine", window.Image(1));
@@ -215,7 +215,7 @@ namespace SOLMETIX_2.Tests
             {
                 RegisterFromFile(window, "alice", window.Image(1));
                 RegisterFromFile(window, "bob", window.Image(2));
-                window.Click("rbdten");
+                window.Click("rdbten");
                 RegisterFromFile(window, "carol", window.Image(3));
                 window.Click("rdbnine");
                 window.Click("btnAddTempIntoBuffer");
@@ -296,7 +296,7 @@ namespace SOLMETIX_2.Tests
             using (Window window = new Window())
             {
                 RegisterFromFile(window, "alice", window.Image(1));
-                window.Click("rbdten");
+                window.Click("rdbten");
                 window.Sensor(window.Image(1));
                 window.Click("btnVerify");
                 Assert.Contains("Verified :False", window.Log);

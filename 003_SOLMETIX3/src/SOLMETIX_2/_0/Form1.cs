@@ -36,7 +36,7 @@ namespace SOLMETIX_2._0
         private Label lblFingerIndexResult;
         private Label lblFPVer;
         private RadioButton rdbnine;
-        private RadioButton rbdten;
+        private RadioButton rdbten;
         private Button btnSetLanguage;
         private ComboBox cboSetLanguage;
         private Button btnRegTplFromFile;
@@ -117,7 +117,7 @@ namespace SOLMETIX_2._0
             this.lblFingerIndexResult = new Label();
             this.lblFPVer = new Label();
             this.rdbnine = new RadioButton();
-            this.rbdten = new RadioButton();
+            this.rdbten = new RadioButton();
             this.btnSetLanguage = new Button();
             this.cboSetLanguage = new ComboBox();
             this.btnRegTplFromFile = new Button();
@@ -260,15 +260,15 @@ namespace SOLMETIX_2._0
             this.rdbnine.Text = "9";
             this.rdbnine.UseVisualStyleBackColor = true;
             this.rdbnine.CheckedChanged += new EventHandler(this.rdbnine_CheckedChanged);
-            this.rbdten.AutoSize = true;
-            this.rbdten.Location = new System.Drawing.Point(0x1ec, 11);
-            this.rbdten.Name = "rbdten";
-            this.rbdten.Size = new Size(0x25, 0x11);
-            this.rbdten.TabIndex = 60;
-            this.rbdten.TabStop = true;
-            this.rbdten.Text = "10";
-            this.rbdten.UseVisualStyleBackColor = true;
-            this.rbdten.CheckedChanged += new EventHandler(this.rbdten_CheckedChanged);
+            this.rdbten.AutoSize = true;
+            this.rdbten.Location = new System.Drawing.Point(0x1ec, 11);
+            this.rdbten.Name = "rdbten";
+            this.rdbten.Size = new Size(0x25, 0x11);
+            this.rdbten.TabIndex = 60;
+            this.rdbten.TabStop = true;
+            this.rdbten.Text = "10";
+            this.rdbten.UseVisualStyleBackColor = true;
+            this.rdbten.CheckedChanged += new EventHandler(this.rdbten_CheckedChanged);
             this.btnSetLanguage.Location = new System.Drawing.Point(0xb2, 0x2b);
             this.btnSetLanguage.Name = "btnSetLanguage";
             this.btnSetLanguage.Size = new Size(0x54, 0x17);
@@ -455,7 +455,7 @@ namespace SOLMETIX_2._0
             base.Controls.Add(this.btnRegTplFromFile);
             base.Controls.Add(this.cboSetLanguage);
             base.Controls.Add(this.btnSetLanguage);
-            base.Controls.Add(this.rbdten);
+            base.Controls.Add(this.rdbten);
             base.Controls.Add(this.rdbnine);
             base.Controls.Add(this.lblFPVer);
             base.Controls.Add(this.lblFingerIndexResult);
@@ -740,9 +740,9 @@ namespace SOLMETIX_2._0
             }
         }
 
-        private void rbdten_CheckedChanged(object sender, EventArgs e)
+        private void rdbten_CheckedChanged(object sender, EventArgs e)
         {
-            if (this.rbdten.Checked)
+            if (this.rdbten.Checked)
             {
                 this.g_sFPVer = "10";
                 this.axSolmetixMain2.SetFPEngineVersion(10);
